@@ -41,7 +41,7 @@ Public Class ClassGame
         If wSerie = 0 Then
             ' A Serie of 0 means a new game, so the seed comes from the seconds elapsed since
             ' midnight.
-            _Serie = Timer
+            _Serie = DateAndTime.Timer
         Else
             _Serie = wSerie
         End If
@@ -294,5 +294,20 @@ Public Class ClassGame
         _IsRunnig = wFlag
         Return wFlag
     End Function
+
+    ' Dimensions de la grille pour l'écran de 240 pixels du Pocket PC
+    Public Enum EnumCols
+        szTronic = 11
+    End Enum
+    Public Enum EnumRows
+        szTronic = 12
+    End Enum
+    Public Enum EnumFirstX
+        szTronic = 8
+    End Enum
+    ' Sous les libellés, qui s'arrêtent à y 20
+    Public Enum EnumFirstY
+        szTronic = 24
+    End Enum
 
 End Class

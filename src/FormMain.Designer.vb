@@ -124,6 +124,7 @@ Partial Class FormMain
         Me.Controls.Add(Me.LAB_ValeurCoup)
         Me.Controls.Add(Me.LAB_Serie)
         Me.Controls.Add(Me.LAB_Score)
+        Me.ClientSize = New System.Drawing.Size(240, 284)
         Me.Menu = Me.MenuPrincipal
         Me.Text = "Net Bubbles"
 

@@ -191,7 +191,7 @@ Public Class FormMain
         Me.AfficherValeurCoup()
 
         ' Traiter la série
-        TheGame = New ClassGame(ClassGame.EnumCols.szTronic, ClassGame.EnumRows.szTronic, ClassGame.EnumFirstX.szTronic, ClassGame.EnumFirstY.szTronic, wColors, wSerie)
+        TheGame = New ClassGame(ClassGame.EnumFirstX.szTronic, ClassGame.EnumFirstY.szTronic, ClassGame.EnumCols.szTronic, ClassGame.EnumRows.szTronic, wColors, wSerie)
         ' The new grid is drawn at once instead of waiting for the next Paint.
         TheGame.ReDraw(Me.CreateGraphics())
 
