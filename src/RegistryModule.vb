@@ -176,12 +176,12 @@ Module RegistryModule
 
         Select Case lValueType
             Case REG_SZ
-                ' cch counts bytes, so cch + 10 characters is more than the data needs, and the
-                ' unused padding stays in the returned string.
+                ' cch counts bytes, so cch + 10 characters is more than the data needs; the text
+                ' ends at its terminating null, and the unused padding after it is dropped.
                 Dim s As String = New String(" "c, cch + 10)
                 lretval = RegQueryValueExString(lhKey, szValueName, 0, lValueType, s, cch)
                 If lretval = ERROR_NONE Then
-                    vValue = s
+                    vValue = Split(s, vbNullChar)(0)
                 Else
                     vValue = ""
                 End If
