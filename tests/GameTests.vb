@@ -39,4 +39,78 @@ Public Class GameTests
         wForm.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub TheNouveauMenusStartAGameWithThatManyColours()
+        Dim wForm As New TestFormMain
+        For Each wItem As MenuItem In {wForm.MEN_Nouveau3, wForm.MEN_Nouveau4, wForm.MEN_Nouveau5}
+            Dim wColors As Integer = CInt(wItem.Text.Substring(0, 1))
+            LeScore = 7
+            ValeurCoup = 3
+            wItem.PerformClick()
+            Assert.Equal(wColors, TheGame.Colors)
+            Assert.Equal({"Score: 0", "0", "Série: " & Hex(TheGame.Serie)}, {wForm.LAB_Score.Text, wForm.LAB_ValeurCoup.Text, wForm.LAB_Serie.Text})
+            Dim wSeen As New SortedSet(Of Integer)
+            For y As Integer = 0 To 11
+                For x As Integer = 0 To 10
+                    wSeen.Add(TestFormMain.Cell(x, y).Color)
+                Next
+            Next
+            Assert.Equal(Enumerable.Range(0, wColors), wSeen)
+        Next
+        wForm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ATapSelectsTheGroupAndShowsItsValueAndALoneBubbleSelectsNothing()
+        Dim wForm As New TestFormMain
+        wForm.NouveauJeu(3, 1)
+        TestFormMain.Arrange("0..........",
+                             "01.........",
+                             "002........")
+        wForm.Tap(0, 11)
+        Assert.Equal({"*..........", "*1.........", "**2........"}, TestFormMain.Grid(3))
+        Assert.Equal("12", wForm.LAB_ValeurCoup.Text)
+        wForm.Tap(1, 10)
+        Assert.Equal({"0..........", "01.........", "002........"}, TestFormMain.Grid(3))
+        Assert.Equal(0, ValeurCoup)
+        Assert.Equal("0", wForm.LAB_ValeurCoup.Text)
+        wForm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ASecondTapPopsTheGroupLetsBubblesFallAndClosesEmptyColumns()
+        Dim wForm As New TestFormMain
+        wForm.NouveauJeu(3, 1)
+        LeScore = 5
+        TestFormMain.Arrange("0..........",
+                             "01........2",
+                             "002......22")
+        wForm.Tap(0, 11)
+        wForm.Tap(0, 11)
+        Assert.Equal({"...........", "..........2", ".......1222"}, TestFormMain.Grid(3))
+        Assert.Equal("Score: 17", wForm.LAB_Score.Text)
+        Assert.Equal(0, ValeurCoup)
+        Assert.True(TheGame.IsRunning)
+        Assert.False(wForm.TimerGameOver.Enabled)
+        wForm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub WhenNoTwoTouchingBubblesShareAColourTheGameIsOverAndTakesNoMoreTaps()
+        Dim wForm As New TestFormMain
+        wForm.NouveauJeu(3, 1)
+        TestFormMain.Arrange("001........")
+        wForm.Tap(0, 11)
+        wForm.Tap(0, 11)
+        Assert.Equal({"..........1"}, TestFormMain.Grid(1))
+        Assert.False(TheGame.IsRunning)
+        Assert.True(wForm.TimerGameOver.Enabled)
+        wForm.TimerGameOver.Enabled = False
+        TestFormMain.Arrange("........111")
+        wForm.Tap(10, 11)
+        Assert.Equal({"........111"}, TestFormMain.Grid(1))
+        Assert.Equal(0, ValeurCoup)
+        wForm.Dispose()
+    End Sub
+
 End Class

@@ -63,9 +63,10 @@ Friend Module Program
     ''' <summary>
     ''' Runs wAction on the first open form of type T for which wReady holds, from a timer that
     ''' ticks in the modal loop of the code under test. A form that is not ready within ten seconds
-    ''' is closed, so that the test fails instead of hanging.
+    ''' is closed, so that the test fails instead of hanging. Disposing the timer returned drops
+    ''' what has not run.
     ''' </summary>
-    Public Sub OnDialog(Of T As Form)(ByVal wReady As Func(Of T, Boolean), ByVal wAction As Action(Of T))
+    Public Function OnDialog(Of T As Form)(ByVal wReady As Func(Of T, Boolean), ByVal wAction As Action(Of T)) As Timer
         Dim wTimer As New Timer With {.Interval = 50}
         Dim wDeadline As Date = Now.AddSeconds(10)
         AddHandler wTimer.Tick,
@@ -84,7 +85,8 @@ Friend Module Program
                 Next
             End Sub
         wTimer.Start()
-    End Sub
+        Return wTimer
+    End Function
 
     ''' <summary>
     ''' Starts the program as its Sub Main does, and quits it once its main window is shown.
