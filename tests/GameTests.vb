@@ -4,20 +4,11 @@ Public Class GameTests
     Public Sub NewGameFillsTheGridFromItsSeriesAndAPopScoresTheGroup()
         Dim wForm As New TestFormMain
         wForm.NouveauJeu(3, &H1234)
-        Dim wFirst(10, 11) As Integer
-        For y As Integer = 0 To 11
-            For x As Integer = 0 To 10
-                Assert.Equal(ClassBubble.EnumBubbleStatus.Normal, TestFormMain.Cell(x, y).Statut)
-                wFirst(x, y) = TestFormMain.Cell(x, y).Color
-            Next
-        Next
+        Dim wFirst As String() = TestFormMain.Grid(12)
+        Assert.All(wFirst, Sub(r) Assert.Matches("^[0-2]{11}$", r))
         Assert.Null(TheGame.HitTest(11 * 20 + 12, 12))
         wForm.NouveauJeu(3, &H1234)
-        For y As Integer = 0 To 11
-            For x As Integer = 0 To 10
-                Assert.Equal(wFirst(x, y), TestFormMain.Cell(x, y).Color)
-            Next
-        Next
+        Assert.Equal(wFirst, TestFormMain.Grid(12))
 
         ' The first bubble of the bottom row that has a neighbour of its colour above it.
         Dim wX As Integer = 0
@@ -25,12 +16,7 @@ Public Class GameTests
             wX += 1
         End While
         wForm.Tap(wX, 11)
-        Dim wCount As Integer = 0
-        For y As Integer = 0 To 11
-            For x As Integer = 0 To 10
-                If TestFormMain.Cell(x, y).Statut = ClassBubble.EnumBubbleStatus.Selected Then wCount += 1
-            Next
-        Next
+        Dim wCount As Integer = String.Concat(TestFormMain.Grid(12)).Count(Function(c) c = "*"c)
         Assert.True(wCount > 1)
         Assert.Equal(wCount * (wCount - 1), ValeurCoup)
         wForm.Tap(wX, 11)
@@ -49,12 +35,7 @@ Public Class GameTests
             wItem.PerformClick()
             Assert.Equal(wColors, TheGame.Colors)
             Assert.Equal({"Score: 0", "0", "Série: " & Hex(TheGame.Serie)}, {wForm.LAB_Score.Text, wForm.LAB_ValeurCoup.Text, wForm.LAB_Serie.Text})
-            Dim wSeen As New SortedSet(Of Integer)
-            For y As Integer = 0 To 11
-                For x As Integer = 0 To 10
-                    wSeen.Add(TestFormMain.Cell(x, y).Color)
-                Next
-            Next
+            Dim wSeen As IEnumerable(Of Integer) = String.Concat(TestFormMain.Grid(12)).Distinct().OrderBy(Function(c) c).Select(Function(c) AscW(c) - AscW("0"c))
             Assert.Equal(Enumerable.Range(0, wColors), wSeen)
         Next
         wForm.Dispose()
