@@ -53,9 +53,9 @@ Module RegistryModule
                                   ByVal Hkey As Integer, _
                                   ByVal lpValueName As String, _
                                   ByVal lpReserved As Integer, _
-                                  ByVal lpType As Integer, _
-                                  ByVal lpData As Integer, _
-                                  ByVal lpcbData As Integer _
+                                  ByRef lpType As Integer, _
+                                  ByRef lpData As Integer, _
+                                  ByRef lpcbData As Integer _
                                   ) As Integer
 
     ''' <summary>
@@ -98,7 +98,7 @@ Module RegistryModule
                                  ByVal Reserved As Integer, _
                                  ByVal dwType As Integer, _
                                  ByRef lpValue As Integer, _
-                                 ByRef cbData As Integer _
+                                 ByVal cbData As Integer _
                                  ) As Integer
 
     Public Function CreateNewKey(ByVal lSection As Integer, ByVal sNewKeyName As String) As Integer
