@@ -34,7 +34,9 @@ Public Class ClassBubble
             Case EnumBubbleStatus.Empty
                 Dim blank As Drawing.Color = Nothing
                 ' An empty cell has no image; painting it white erases the earlier drawing.
-                Graph.FillRectangle(New SolidBrush(System.Drawing.Color.White), Position)
+                Dim wBrush As New SolidBrush(System.Drawing.Color.White)
+                Graph.FillRectangle(wBrush, Position)
+                wBrush.Dispose()
             Case EnumBubbleStatus.Inter
                 Graph.DrawImage(ILInter.Images(Color), Position.Left, Position.Top)
         End Select

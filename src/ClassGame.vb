@@ -76,7 +76,9 @@ Public Class ClassGame
         Dim y As Integer
         Dim wGraphics As Graphics = Graphics.FromImage(_Bitmap)
         wGraphics.Clear(Color.White)
-        wGraphics.DrawRectangle(New Pen(Color.Black), 0, 0, _Bitmap.Width - 1, _Bitmap.Height - 1)
+        Dim wPen As New Pen(Color.Black)
+        wGraphics.DrawRectangle(wPen, 0, 0, _Bitmap.Width - 1, _Bitmap.Height - 1)
+        wPen.Dispose()
         wGraphics.Dispose()
         For y = 0 To Rows - 1
             For x = 0 To Cols - 1

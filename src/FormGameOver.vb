@@ -5,13 +5,15 @@ Public Class FormGameOver
     Private _FlagEntreeScore As Boolean
 
     ''' <summary>
-    ''' The image is read from the embedded resource on every paint and disposed right after
-    ''' drawing, so no bitmap is kept between paints.
+    ''' The image is read from the embedded resource on every paint and disposed, with its stream,
+    ''' right after drawing, so no bitmap is kept between paints.
     ''' </summary>
     Private Sub FormGameOver_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        Dim wImage As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("NetBubbles.GameOver.jpg"))
+        Dim wStream As IO.Stream = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("NetBubbles.GameOver.jpg")
+        Dim wImage As New Bitmap(wStream)
         e.Graphics.DrawImage(wImage, 0, 0)
         wImage.Dispose()
+        wStream.Close()
     End Sub
 
     Private Sub FormGameOver_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

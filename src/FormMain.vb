@@ -21,8 +21,11 @@ Public Class FormMain
             Me.LAB_Score.Visible = False
             Me.LAB_ValeurCoup.Visible = False
             Me.LAB_Serie.Visible = False
-            Dim LeSplash As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("NetBubbles.Splash.jpg"))
+            Dim LeStream As IO.Stream = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("NetBubbles.Splash.jpg")
+            Dim LeSplash As New Bitmap(LeStream)
             e.Graphics.DrawImage(LeSplash, 0, 0)
+            LeSplash.Dispose()
+            LeStream.Close()
         Else
             e.Graphics.Clear(Color.White)
             Me.LAB_Score.Visible = True
@@ -157,6 +160,7 @@ Public Class FormMain
                 TimerGameOver.Enabled = True
             End If
         End If
+        wGraph.Dispose()
 
     End Sub
 
@@ -193,7 +197,9 @@ Public Class FormMain
         ' Traiter la série
         TheGame = New ClassGame(ClassGame.EnumFirstX.szTronic, ClassGame.EnumFirstY.szTronic, ClassGame.EnumCols.szTronic, ClassGame.EnumRows.szTronic, wColors, wSerie)
         ' The new grid is drawn at once instead of waiting for the next Paint.
-        TheGame.ReDraw(Me.CreateGraphics())
+        wGraph = Me.CreateGraphics
+        TheGame.ReDraw(wGraph)
+        wGraph.Dispose()
 
         Me.AfficherSerie()
 

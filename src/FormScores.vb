@@ -42,9 +42,11 @@ Public Class FormScores
 #End Region
 
     Private Sub FormScores_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
-        Dim wBMP As New Bitmap(Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("NetBubbles.Scores.jpg"))
+        Dim wStream As IO.Stream = Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("NetBubbles.Scores.jpg")
+        Dim wBMP As New Bitmap(wStream)
         e.Graphics.DrawImage(wBMP, 0, 0)
         wBMP.Dispose()
+        wStream.Close()
     End Sub
 
     Private Sub FormScores_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Activated
