@@ -8,7 +8,7 @@ Public Class ClassGame
     Private _Matrix As ClassBubble(,)
     Private _Bitmap As Bitmap
     Private _Serie As Long
-    Private _IsRunnig As Boolean
+    Private _IsRunning As Boolean
     Private _Colors As Integer
     ' Propriétés en lecture seule
     Public ReadOnly Property Serie As Long
@@ -18,7 +18,7 @@ Public Class ClassGame
     End Property
     Public ReadOnly Property IsRunning As Boolean
         Get
-            Return _IsRunnig
+            Return _IsRunning
         End Get
     End Property
     Public ReadOnly Property Colors As Integer
@@ -68,7 +68,7 @@ Public Class ClassGame
                 _Matrix(x, y) = wBubble
             Next
         Next
-        _IsRunnig = True
+        _IsRunning = True
     End Sub
 
     Public Sub ReDraw(ByVal wFormGraphics As Graphics)
@@ -293,7 +293,7 @@ Public Class ClassGame
                 End If
             Next
         End If
-        _IsRunnig = wFlag
+        _IsRunning = wFlag
         Return wFlag
     End Function
 
