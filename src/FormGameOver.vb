@@ -109,8 +109,7 @@ Public Class FormGameOver
             If wValeur <> "" Then wValeur &= Chr(2)
             wValeur = wValeur & wScore.Nom & Chr(1) & wScore.Serie & Chr(1) & wScore.Valeur
         Next
-        ' &H80000002 is HKEY_LOCAL_MACHINE.
-        SetKeyValue(&H80000002, "Software\NetBubbles\Scores", wRegKey, wValeur, 1)
+        SetKeyValue(HKEY_LOCAL_MACHINE, RegKeyScores, wRegKey, wValeur, REG_SZ)
     End Sub
 
     Private Sub FormGameOver_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed

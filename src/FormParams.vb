@@ -21,7 +21,7 @@ Public Class FormParams
     Private Sub FormParams_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         FlagSound = CHK_Son.Checked
         ' Saved on every close, as "1" or "0" under HKEY_LOCAL_MACHINE.
-        SetKeyValue(&H80000002, "Software\NetBubbles\Params", "Sound", CStr(IIf(FlagSound, "1", "0")), 1)
+        SetKeyValue(HKEY_LOCAL_MACHINE, RegKeyParams, "Sound", CStr(IIf(FlagSound, "1", "0")), REG_SZ)
     End Sub
 
 End Class
