@@ -32,7 +32,6 @@ Public Class ClassBubble
             Case EnumBubbleStatus.Selected
                 Graph.DrawImage(ILSelected.Images(Color), Position.Left, Position.Top)
             Case EnumBubbleStatus.Empty
-                Dim blank As Drawing.Color = Nothing
                 ' An empty cell has no image; painting it white erases the earlier drawing.
                 Dim wBrush As New SolidBrush(System.Drawing.Color.White)
                 Graph.FillRectangle(wBrush, Position)
@@ -47,7 +46,6 @@ Public Class ClassBubble
     Public Sub DrawRectangle(ByVal wBitmap As Bitmap)
         Dim Graph As Graphics
         Graph = Graphics.FromImage(wBitmap)
-        Dim blank As Drawing.Color = Nothing
         Graph.DrawRectangle(New Pen(System.Drawing.Color.Black), Position)
         Graph.Dispose()
     End Sub

@@ -152,7 +152,6 @@ Public Class ClassGame
                     wMatrice.Statut = ClassBubble.EnumBubbleStatus.Normal
                     wMatrice.Show(_Bitmap)
                 End If
-                wMatrice = Nothing
             Next
         Next
         ' Passing Nothing updates only the off-screen bitmap.

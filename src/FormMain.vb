@@ -38,7 +38,7 @@ Public Class FormMain
 
     Private Sub FormMain_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
         Dim wSound As ClassSound
-        Dim wNbCoups As Object
+        Dim wNbCoups As Integer
         Dim wBubble As ClassBubble
         Dim wColIndex As Integer
         Dim wGraph As Graphics

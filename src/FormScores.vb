@@ -21,7 +21,7 @@ Public Class FormScores
         LAB_NombreCouleurs.Text = String.Format("{0} couleurs.", wColors)
         LV_Score.Items.Clear()
         _Colors = wColors
-        If wTableau(0) Is Nothing = True Then Exit Sub
+        If wTableau(0) Is Nothing Then Exit Sub
         Dim wLstItem As System.Windows.Forms.ListViewItem
         Dim wLstSubItem As System.Windows.Forms.ListViewItem.ListViewSubItem
         For Each wScore As ClassScore In wTableau

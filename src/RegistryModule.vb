@@ -148,7 +148,7 @@ Module RegistryModule
             Case REG_SZ
                 ' The data includes a terminating null, and cbData counts UTF-16 bytes, so "abc"
                 ' becomes 4 characters, or 8 bytes.
-                sValue = vValue + "" + vbNullChar
+                sValue = vValue + vbNullChar
                 lretval = RegSetValueExString(hkey, sValueName, 0, lType, sValue, Len(sValue) * 2)
             Case REG_DWORD
                 ' This is an implicit conversion: text that is not a number throws here, before
