@@ -93,12 +93,12 @@ Public Class ClassGame
     Public Function HitTest(ByVal px As Integer, ByVal py As Integer) As ClassBubble
         Dim x As Integer
         Dim y As Integer
-        Dim wMatrice As ClassBubble
+        Dim wBubble As ClassBubble
         For y = 0 To Rows - 1
             For x = 0 To Cols - 1
-                wMatrice = _Matrix(x, y)
-                If wMatrice.Position.Contains(px, py) Then
-                    Return wMatrice
+                wBubble = _Matrix(x, y)
+                If wBubble.Position.Contains(px, py) Then
+                    Return wBubble
                 End If
             Next
         Next
@@ -107,8 +107,8 @@ Public Class ClassGame
     End Function
 
     Public Sub DrawBubble(ByVal x As Integer, ByVal y As Integer, ByVal wGraphics As Graphics)
-        Dim wMatrice As ClassBubble = _Matrix(x, y)
-        wMatrice.Show(_Bitmap)
+        Dim wBubble As ClassBubble = _Matrix(x, y)
+        wBubble.Show(_Bitmap)
         wGraphics.DrawImage(_Bitmap, Left, Top)
     End Sub
 
@@ -144,13 +144,13 @@ Public Class ClassGame
     Public Sub CancelSelection(ByVal wGraphics As Graphics)
         ' Retour des bulles selectionnées en status normal
         Dim x, y As Integer
-        Dim wMatrice As ClassBubble
+        Dim wBubble As ClassBubble
         For y = 0 To Rows - 1
             For x = 0 To Cols - 1
-                wMatrice = _Matrix(x, y)
-                If wMatrice.Statut = ClassBubble.EnumBubbleStatus.Selected Then
-                    wMatrice.Statut = ClassBubble.EnumBubbleStatus.Normal
-                    wMatrice.Show(_Bitmap)
+                wBubble = _Matrix(x, y)
+                If wBubble.Statut = ClassBubble.EnumBubbleStatus.Selected Then
+                    wBubble.Statut = ClassBubble.EnumBubbleStatus.Normal
+                    wBubble.Show(_Bitmap)
                 End If
             Next
         Next

@@ -38,7 +38,7 @@ Public Class FormMain
 
     Private Sub FormMain_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
         Dim wSound As ClassSound
-        Dim wNbCoups As Integer
+        Dim wNbBulles As Integer
         Dim wBubble As ClassBubble
         Dim wColIndex As Integer
         Dim wGraph As Graphics
@@ -69,17 +69,17 @@ Public Class FormMain
             ' The value label is reset before Find, so it reads 0 when the group turns out too
             ' small.
             Me.AfficherValeurCoup()
-            wNbCoups = TheGame.Find(wBubble.x, wBubble.y, wBubble.Color)
+            wNbBulles = TheGame.Find(wBubble.x, wBubble.y, wBubble.Color)
 
             ' A lone bubble cannot be popped. With a count of 1 or less, the selection is cleared
             ' and the error sound plays.
-            If wNbCoups > 1 Then
+            If wNbBulles > 1 Then
                 ' Redessiner les bulles
                 TheGame.Refresh(wGraph)
 
                 ' A group of n bubbles is worth n × (n − 1). For example, 5 bubbles score 20 and
                 ' 13 bubbles score 156, so groups of 13 or more play the louder sound.
-                ValeurCoup = wNbCoups * (wNbCoups - 1)
+                ValeurCoup = wNbBulles * (wNbBulles - 1)
                 Me.AfficherValeurCoup()
 
                 ' Son de sélection

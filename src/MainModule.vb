@@ -54,14 +54,14 @@ Module MainModule
         Dim wTableau() As String
         wChaine = QueryValue(HKEY_LOCAL_MACHINE, RegKeyScores, wRegKey)
         Dim wTabLigne() As String = Split(wChaine, ChrW(2))
-        Dim wNNbScores As Integer
+        Dim wNbScores As Integer
         If wTabLigne.Length <= 10 Then
-            wNNbScores = wTabLigne.Length - 1
+            wNbScores = wTabLigne.Length - 1
         Else
-            wNNbScores = 4
+            wNbScores = 4
         End If
-        ReDim wLesScores(wNNbScores)
-        For I As Integer = 0 To wNNbScores
+        ReDim wLesScores(wNbScores)
+        For I As Integer = 0 To wNbScores
             wTableau = Split(wTabLigne(I), ChrW(1))
             ' An entry without exactly three fields stays Nothing.
             If wTableau.Length = 3 Then
@@ -77,10 +77,10 @@ Module MainModule
     Public Sub LVAutosize(ByVal wLV As ListView)
         If wLV.Focus = True Then
             Dim wHand As Integer = GetFocus()
-            For iRow As Integer = 0 To wLV.Columns.Count - 1
+            For iColumn As Integer = 0 To wLV.Columns.Count - 1
                 ' -2 sizes each column to fit both its header and its content.
-                SendMessage(wHand, LVM_SETCOLUMNWIDTH, iRow, -2)
-            Next iRow
+                SendMessage(wHand, LVM_SETCOLUMNWIDTH, iColumn, -2)
+            Next iColumn
         End If
     End Sub
 
