@@ -184,7 +184,6 @@ Public Class FormMain
         ' Nettoyer le dessin
         wGraph = Me.CreateGraphics
         wGraph.Clear(Color.White)
-        wGraph.Dispose()
 
         ' Initialiser le score
         LeScore = 0
@@ -197,7 +196,6 @@ Public Class FormMain
         ' Traiter la série
         TheGame = New ClassGame(ClassGame.EnumFirstX.szTronic, ClassGame.EnumFirstY.szTronic, ClassGame.EnumCols.szTronic, ClassGame.EnumRows.szTronic, wColors, wSerie)
         ' The new grid is drawn at once instead of waiting for the next Paint.
-        wGraph = Me.CreateGraphics
         TheGame.ReDraw(wGraph)
         wGraph.Dispose()
 
